@@ -264,6 +264,8 @@ Public Class GCU
         Try
             Dim read As Integer
             read = mysocket.EndReceive(ar)
+            ' Socket_Receive holds only this read; a partial frame waits in Buffer_Receive.
+            Socket_Receive = ""
             Dim i As Integer
             For i = 0 To read - 1
                 ' Chr maps each byte to one character, which keeps STX (2) and ETX (3) intact for
@@ -733,9 +735,8 @@ Public Class GCU
                 Case 3
                     Me.WerteV("Vorhalt") = locempfang.Substring(1, 1)
                     Me.WerteV("RawData") = locempfang
-                    ' ReceiveCallback passes the whole accumulated Socket_Receive, not just the
-                    ' new bytes. Both strings must therefore be emptied once a frame is decoded,
-                    ' or the next chunk would append bytes that were already parsed.
+                    ' Both strings are emptied once a frame is decoded, so bytes after it in the
+                    ' same read are dropped.
                     Me.Socket_Receive = ""
                     Me.Buffer_Receive = ""
                     Me.ReceiveOK = True

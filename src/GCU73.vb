@@ -256,10 +256,10 @@ Public Class GCU73
         Try
             Dim bytesRead As Integer = mysocket.EndReceive(ar)
 
-
+            ' Socket_Receive holds only this read; a partial frame waits in Buffer_Receive.
+            Socket_Receive = ""
             For i As Integer = 0 To bytesRead - 1
                 ' Each byte is mapped to one character, matching the ASCII encoding used by Send.
-                ' Socket_Receive keeps growing until a frame is evaluated and clears it.
                 Socket_Receive &= Chr(buffer(i))
             Next
 
