@@ -109,7 +109,7 @@ Module Geraete
     End Function
 
     Function Zahl(wert As Integer, stellen As Integer) As String
-        Return Math.Abs(wert).ToString(New String("0"c, stellen)).Substring(0, stellen)
+        Return Right(Math.Abs(wert).ToString(New String("0"c, stellen)), stellen)
     End Function
 
 #Region "GCU73"
