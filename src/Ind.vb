@@ -2,8 +2,8 @@ Imports System.Net.Sockets
 
 
 ''' <summary>
-''' Client for the measuring indicator. Connect always builds a new socket, and received text
-''' accumulates in Socket_Receive.
+''' Client for the measuring indicator. Connect always builds a new socket, and Socket_Receive
+''' holds the text of the latest read.
 ''' </summary>
 Public Class Ind
 
@@ -191,8 +191,8 @@ Public Class Ind
             Dim bytesRead As Integer
             ' Read data from the remote device.
             bytesRead = mysocket.EndReceive(ar)
-            ' Each received byte becomes one character. The text is appended and never cleared
-            ' here, so Socket_Receive grows over all replies.
+            ' Each received byte becomes one character. Socket_Receive holds only this read.
+            Socket_Receive = ""
             For i = 0 To bytesRead - 1
                 Socket_Receive &= Chr(buffer(i))
             Next
@@ -200,7 +200,7 @@ Public Class Ind
             ' Reading is re-armed before evaluation, so incoming data is not held up by the
             ' display update.
             Receive()
-            ' Passes the whole accumulated text, not only the bytes of this read.
+            ' Passes the text of this read alone.
             Auswerten(Socket_Receive)
 
 

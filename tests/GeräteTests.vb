@@ -81,17 +81,21 @@ Public Class GeräteTests
 
     <Fact>
     Sub IND560_Protokoll_anfordern()
-        Using gerät As New Gegenstelle(Function(t) If(t = "P", "G     12.50 kg" & vbCrLf, Nothing))
+        Dim antworten As New Queue(Of String)({"G     12.50 kg" & vbCrLf, "G     14.17 kg" & vbCrLf})
+        Using gerät As New Gegenstelle(Function(t) If(t = "P", antworten.Dequeue(), Nothing))
             Dim ind As New Ind("127.0.0.1", gerät.Port)
             Try
                 ind.Connect()
                 ind.Send_Protokoll()
                 Assert.True(Gegenstelle.Warten(Function() ind.Rohdaten IsNot Nothing))
+                Assert.Equal("G     12.50 kg" & vbCrLf, ind.Rohdaten)
+                ind.Send_Protokoll()
+                Assert.True(Gegenstelle.Warten(Function() ind.Rohdaten.EndsWith("14.17 kg" & vbCrLf)))
             Finally
                 ind.Close()
             End Try
-            Assert.Equal("P", gerät.Text)
-            Assert.Equal("G     12.50 kg" & vbCrLf, ind.Rohdaten)
+            Assert.Equal("PP", gerät.Text)
+            Assert.Equal("G     14.17 kg" & vbCrLf, ind.Rohdaten)
         End Using
     End Sub
 
