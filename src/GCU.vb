@@ -23,7 +23,8 @@ Public Class GCU
     Event Fehlerevent(ByVal gerät As String, ByVal proz As String, ByVal meld As String)
 
     'Fields
-    Public FiFo As Queue = New Queue
+    ' Synchronized, because the window queues orders while the cycle thread takes them out.
+    Public FiFo As Queue = Queue.Synchronized(New Queue)
     Private order As cordergcu
     Private orderneu As cordergcu
     Property IP As String
@@ -39,6 +40,10 @@ Public Class GCU
     ''' </summary>
     Private buffer(1024) As Byte
     Private state As Object
+    ''' <summary>
+    ''' The read posted last. Receive posts another only once it has completed.
+    ''' </summary>
+    Private receiveResult As IAsyncResult
     Private AsyncCB As New AsyncCallback(AddressOf ReceiveCallback)
     Private AsyncCBSend As New AsyncCallback(AddressOf SendCallback)
     ''' <summary>
@@ -102,42 +107,45 @@ Public Class GCU
 
     Public Sub Dictionary_anlegen()
         Try
-            'Dictionaries anlegen
-            Me.WerteFrage.Clear()
-            Me.WerteY.Clear()
-            Me.Wertemklein.Clear()
-            Me.WerteMgross.Clear()
-            Me.WerteV.Clear()
-            Me.WerteE.Clear()
-            Me.WerteAllg.Clear()
-            Me.WerteFrage.Add("NullstellenSoll", Nothing)
-            Me.WerteFrage.Add("Leistung", Nothing)
-            Me.WerteFrage.Add("Gewicht", Nothing)
-            Me.WerteFrage.Add("RawData", Nothing)
-            Me.WerteV.Add("Vorhalt", Nothing)
-            Me.WerteV.Add("RawData", Nothing)
-            Me.WerteMgross.Add("Nachlauf", Nothing)
-            Me.WerteMgross.Add("Gewicht", Nothing)
-            Me.WerteMgross.Add("Sollwert", Nothing)
-            Me.WerteMgross.Add("Leistung", Nothing)
-            Me.WerteMgross.Add("RawData", Nothing)
-            Me.Wertemklein.Add("Nachlauf", Nothing)
-            Me.Wertemklein.Add("Gewicht", Nothing)
-            Me.Wertemklein.Add("Sollwert", Nothing)
-            Me.Wertemklein.Add("Leistung", Nothing)
-            Me.Wertemklein.Add("RawData", Nothing)
-            Me.WerteY.Add("Bestätigt", Nothing)
-            Me.WerteY.Add("Vorzeichen", Nothing)
-            Me.WerteY.Add("Gewicht", Nothing)
-            Me.WerteY.Add("Protokollnummer", Nothing)
-            Me.WerteY.Add("Tara", Nothing)
-            Me.WerteY.Add("FehlerEichfähig", Nothing)
-            Me.WerteY.Add("FehlerMesswertgeber", Nothing)
-            Me.WerteY.Add("WaageÜberlast", Nothing)
-            Me.WerteY.Add("RawData", Nothing)
-            Me.WerteE.Add("Korrekturfaktor", Nothing)
-            Me.WerteE.Add("RawData", Nothing)
-            Me.WerteAllg.Add("RawData", Nothing)
+            ' Locked like Receive_GCU, so a reset does not run into a frame being decoded.
+            SyncLock Me.IP
+                'Dictionaries anlegen
+                Me.WerteFrage.Clear()
+                Me.WerteY.Clear()
+                Me.Wertemklein.Clear()
+                Me.WerteMgross.Clear()
+                Me.WerteV.Clear()
+                Me.WerteE.Clear()
+                Me.WerteAllg.Clear()
+                Me.WerteFrage.Add("NullstellenSoll", Nothing)
+                Me.WerteFrage.Add("Leistung", Nothing)
+                Me.WerteFrage.Add("Gewicht", Nothing)
+                Me.WerteFrage.Add("RawData", Nothing)
+                Me.WerteV.Add("Vorhalt", Nothing)
+                Me.WerteV.Add("RawData", Nothing)
+                Me.WerteMgross.Add("Nachlauf", Nothing)
+                Me.WerteMgross.Add("Gewicht", Nothing)
+                Me.WerteMgross.Add("Sollwert", Nothing)
+                Me.WerteMgross.Add("Leistung", Nothing)
+                Me.WerteMgross.Add("RawData", Nothing)
+                Me.Wertemklein.Add("Nachlauf", Nothing)
+                Me.Wertemklein.Add("Gewicht", Nothing)
+                Me.Wertemklein.Add("Sollwert", Nothing)
+                Me.Wertemklein.Add("Leistung", Nothing)
+                Me.Wertemklein.Add("RawData", Nothing)
+                Me.WerteY.Add("Bestätigt", Nothing)
+                Me.WerteY.Add("Vorzeichen", Nothing)
+                Me.WerteY.Add("Gewicht", Nothing)
+                Me.WerteY.Add("Protokollnummer", Nothing)
+                Me.WerteY.Add("Tara", Nothing)
+                Me.WerteY.Add("FehlerEichfähig", Nothing)
+                Me.WerteY.Add("FehlerMesswertgeber", Nothing)
+                Me.WerteY.Add("WaageÜberlast", Nothing)
+                Me.WerteY.Add("RawData", Nothing)
+                Me.WerteE.Add("Korrekturfaktor", Nothing)
+                Me.WerteE.Add("RawData", Nothing)
+                Me.WerteAllg.Add("RawData", Nothing)
+            End SyncLock
         Catch ex As Exception
 
         End Try
@@ -173,6 +181,7 @@ Public Class GCU
                 Me.Dictionary_anlegen()
             Else
                 If mysocket.Connected = False Then
+                    mysocket.Close()
                     mysocket = Nothing
                     mysocket = New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
                     mysocket.BeginConnect(RemoteEP, New AsyncCallback(AddressOf ConnectCallback), mysocket) 'Verbinden mit Callback
@@ -248,9 +257,11 @@ Public Class GCU
     ''' <remarks></remarks>
     Public Sub Receive()
         Try
-            ' Only one read is outstanding per call, so Receive must be issued for each expected
-            ' reply.
-            mysocket.BeginReceive(Me.buffer, 0, 1024, Net.Sockets.SocketFlags.None, AsyncCB, state)
+            ' A read is posted only when none is pending, so a reply is never read into the
+            ' buffer by two reads at once.
+            If IsNothing(receiveResult) OrElse receiveResult.IsCompleted Then
+                receiveResult = mysocket.BeginReceive(Me.buffer, 0, 1024, Net.Sockets.SocketFlags.None, AsyncCB, state)
+            End If
         Catch ex As Exception
         End Try
     End Sub
@@ -302,6 +313,7 @@ Public Class GCU
     Public Sub Send_Sollwert(ByVal protokoll As cEnum.GCU_Protokolle, ByVal val As Integer, ByVal _Continuous As Boolean)
         Try
             orderneu = New cordergcu(Me.Kennung, protokoll, val)
+            orderneu.Continuous = _Continuous
             FiFo.Enqueue(orderneu)
         Catch ex As Exception
             Me.Fehlermeldungen.Add("add abfrage")
@@ -630,8 +642,9 @@ Public Class GCU
 
     Public Sub Close()
         ' Terminate is set first so the cycle loops and their reconnect loops stop at their next
-        ' check.
+        ' check. A cycle paused by Thread_stoppen is let go, so that it can end.
         Me.Terminate = True
+        halt.Set()
 
         Try
             If IsNothing(mysocket) = False Then
@@ -644,6 +657,8 @@ Public Class GCU
             End If
         Catch ex As Exception
             Me.Fehlermeldungen.Add("close")
+        Finally
+            mysocket?.Close()
         End Try
     End Sub
 
@@ -735,10 +750,9 @@ Public Class GCU
                 Case 3
                     Me.WerteV("Vorhalt") = locempfang.Substring(1, 1)
                     Me.WerteV("RawData") = locempfang
-                    ' Both strings are emptied once a frame is decoded, so bytes after it in the
-                    ' same read are dropped.
+                    ' Receive_GCU has already taken the frame out of Buffer_Receive; bytes after it
+                    ' in the same read stay there for the next pass.
                     Me.Socket_Receive = ""
-                    Me.Buffer_Receive = ""
                     Me.ReceiveOK = True
                     ' Setting Wait and receiveDone releases the cycle thread from its waits before
                     ' their timeouts run out.
@@ -755,7 +769,6 @@ Public Class GCU
                     Me.WerteMgross("RawData") = locempfang
                     Me.ReceiveOK = True
                     Me.Socket_Receive = ""
-                    Me.Buffer_Receive = ""
                     Me.Wait.Set()
                     Me.receiveDone.Set()
 
@@ -768,7 +781,6 @@ Public Class GCU
                     Me.Wertemklein("Nachlauf") = locempfang.Substring(2, 8)
                     Me.Wertemklein("RawData") = locempfang
                     Me.Socket_Receive = ""
-                    Me.Buffer_Receive = ""
                     Me.ReceiveOK = True
                     Me.Wait.Set()
                     Me.receiveDone.Set()
@@ -780,7 +792,6 @@ Public Class GCU
                     Me.WerteFrage("NullstellenSoll") = locempfang.Substring(1, 1)
                     Me.WerteFrage("RawData") = locempfang
                     Me.Socket_Receive = ""
-                    Me.Buffer_Receive = ""
                     Me.ReceiveOK = True
                     Me.Wait.Set()
                     Me.receiveDone.Set()
@@ -798,7 +809,6 @@ Public Class GCU
                     Me.WerteY("ProtokollOk") = True
                     Me.WerteY("RawData") = locempfang
                     Me.Socket_Receive = ""
-                    Me.Buffer_Receive = ""
                     Me.ReceiveOK = True
                     Me.Wait.Set()
                     Me.receiveDone.Set()
@@ -809,7 +819,6 @@ Public Class GCU
                     Me.WerteE("Korrekturfaktor") = locempfang.Substring(4, 5)
                     Me.WerteE("RawData") = locempfang
                     Me.Socket_Receive = ""
-                    Me.Buffer_Receive = ""
                     Me.ReceiveOK = True
                     Me.Wait.Set()
                     Me.receiveDone.Set()

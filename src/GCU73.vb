@@ -17,7 +17,8 @@ Public Class GCU73
     Public Event Protokollnummer(val As Dictionary(Of String, String))
     Public Property Terminate As Boolean
     Public Property Delay As Integer
-    Public FiFo As New Queue
+    ' Synchronized, because the window queues orders while the cycle thread takes them out.
+    Public FiFo As Queue = Queue.Synchronized(New Queue)
     Private order As corderGCU73
     Private orderneu As corderGCU73
 
@@ -43,6 +44,10 @@ Public Class GCU73
     ''' </summary>
     Dim buffer As Byte() = New Byte(1024) {}
     Private state As Object
+    ''' <summary>
+    ''' The read posted last. Receive posts another only once it has completed.
+    ''' </summary>
+    Private receiveResult As IAsyncResult
     Private AsyncCB As New AsyncCallback(AddressOf ReceiveCallback)
     Private AsyncCBSend As New AsyncCallback(AddressOf SendCallback)
     ''' <summary>
@@ -108,61 +113,62 @@ Public Class GCU73
     ''' <summary>
     ''' Clears before adding, so repeated calls do not throw on duplicate keys. Every value is reset
     ''' to Nothing, and callers use this to drop stale weights after a reconnect or repeated
-    ''' failures.
+    ''' failures. Locked like Receive_GCU, so a reset does not run into a frame being decoded.
     ''' </summary>
     Public Sub Dictionary_anlegen()
         Try
-            Fehlerdict.Clear()
+            SyncLock IP
+                Fehlerdict.Clear()
 
-            WerteRN.Clear()
-            WerteRM.Clear()
-            WerteAllg.Clear()
+                WerteRN.Clear()
+                WerteRM.Clear()
+                WerteAllg.Clear()
 
-            WerteRN.Add("Fehlercode", Nothing)
-            WerteRN.Add("Status", Nothing)
-            WerteRN.Add("Datum", Nothing)
-            WerteRN.Add("Zeit", Nothing)
-            WerteRN.Add("Protokoll", Nothing)
-            WerteRN.Add("Waagennummer", Nothing)
-            WerteRN.Add("Brutto", Nothing)
-            WerteRN.Add("Tara", Nothing)
-            WerteRN.Add("Netto", Nothing)
-            WerteRN.Add("Einheit", Nothing)
-            WerteRN.Add("Taracode", Nothing)
-            WerteRN.Add("Wägebereich", Nothing)
-            WerteRN.Add("Terminalnummer", Nothing)
-            WerteRN.Add("Prüfziffer", Nothing)
+                WerteRN.Add("Fehlercode", Nothing)
+                WerteRN.Add("Status", Nothing)
+                WerteRN.Add("Datum", Nothing)
+                WerteRN.Add("Zeit", Nothing)
+                WerteRN.Add("Protokoll", Nothing)
+                WerteRN.Add("Waagennummer", Nothing)
+                WerteRN.Add("Brutto", Nothing)
+                WerteRN.Add("Tara", Nothing)
+                WerteRN.Add("Netto", Nothing)
+                WerteRN.Add("Einheit", Nothing)
+                WerteRN.Add("Taracode", Nothing)
+                WerteRN.Add("Wägebereich", Nothing)
+                WerteRN.Add("Terminalnummer", Nothing)
+                WerteRN.Add("Prüfziffer", Nothing)
 
-            WerteRM.Add("Fehlercode", Nothing)
-            WerteRM.Add("Status", Nothing)
-            WerteRM.Add("Datum", Nothing)
-            WerteRM.Add("Zeit", Nothing)
-            WerteRM.Add("Protokoll", Nothing)
-            WerteRM.Add("Waagennummer", Nothing)
-            WerteRM.Add("Brutto", Nothing)
-            WerteRM.Add("Tara", Nothing)
-            WerteRM.Add("Netto", Nothing)
-            WerteRM.Add("Einheit", Nothing)
-            WerteRM.Add("Taracode", Nothing)
-            WerteRM.Add("Wägebereich", Nothing)
-            WerteRM.Add("Terminalnummer", Nothing)
-            WerteRM.Add("Prüfziffer", Nothing)
+                WerteRM.Add("Fehlercode", Nothing)
+                WerteRM.Add("Status", Nothing)
+                WerteRM.Add("Datum", Nothing)
+                WerteRM.Add("Zeit", Nothing)
+                WerteRM.Add("Protokoll", Nothing)
+                WerteRM.Add("Waagennummer", Nothing)
+                WerteRM.Add("Brutto", Nothing)
+                WerteRM.Add("Tara", Nothing)
+                WerteRM.Add("Netto", Nothing)
+                WerteRM.Add("Einheit", Nothing)
+                WerteRM.Add("Taracode", Nothing)
+                WerteRM.Add("Wägebereich", Nothing)
+                WerteRM.Add("Terminalnummer", Nothing)
+                WerteRM.Add("Prüfziffer", Nothing)
 
-            WerteAllg.Add("RawData", Nothing)
+                WerteAllg.Add("RawData", Nothing)
 
-            ' Keys are the two-character error codes from positions 1-2 of a frame. "00" means no
-            ' error.
-            Fehlerdict.Add("00", "iO")
-            Fehlerdict.Add("11", "Allg Waagenfehler")
-            Fehlerdict.Add("12", "Waage in Überlast")
-            Fehlerdict.Add("13", "Waage in Bewegung")
-            Fehlerdict.Add("15", "Tarierungs oder Nullsetzfehler")
-            Fehlerdict.Add("16", "Drucker nicht bereit")
-            Fehlerdict.Add("17", "Druckmuster enthält ungültiges Kommando")
-            Fehlerdict.Add("31", "Übertragungsfehler")
-            Fehlerdict.Add("32", "Ungültiger Befehl")
-            Fehlerdict.Add("33", "Ungültiger Parameter")
-
+                ' Keys are the two-character error codes from positions 1-2 of a frame. "00" means no
+                ' error.
+                Fehlerdict.Add("00", "iO")
+                Fehlerdict.Add("11", "Allg Waagenfehler")
+                Fehlerdict.Add("12", "Waage in Überlast")
+                Fehlerdict.Add("13", "Waage in Bewegung")
+                Fehlerdict.Add("15", "Tarierungs oder Nullsetzfehler")
+                Fehlerdict.Add("16", "Drucker nicht bereit")
+                Fehlerdict.Add("17", "Druckmuster enthält ungültiges Kommando")
+                Fehlerdict.Add("31", "Übertragungsfehler")
+                Fehlerdict.Add("32", "Ungültiger Befehl")
+                Fehlerdict.Add("33", "Ungültiger Parameter")
+            End SyncLock
 
         Catch ex As Exception
 
@@ -186,6 +192,7 @@ Public Class GCU73
                 Dictionary_anlegen()
             Else
                 If mysocket.Connected = False Then
+                    mysocket.Close()
                     mysocket = Nothing
                     mysocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
                     mysocket.BeginConnect(RemoteEP, New AsyncCallback(AddressOf ConnectCallback), mysocket)
@@ -242,10 +249,15 @@ Public Class GCU73
     End Sub
     Public Sub Receive()
         Try
-            ' state is not used, because the callback reads from the mysocket field.
-            mysocket.BeginReceive(buffer, 0, 1024, 0, AsyncCB, state)
-        Catch ex As Exception
-
+            ' state is not used, because the callback reads from the mysocket field. A read is
+            ' posted only when none is pending, so a reply is never read into the buffer by two
+            ' reads at once.
+            If IsNothing(receiveResult) OrElse receiveResult.IsCompleted Then
+                receiveResult = mysocket.BeginReceive(buffer, 0, 1024, 0, AsyncCB, state)
+            End If
+        Catch ex As ObjectDisposedException
+            ' Only a socket closed by Close is passed over; a socket error reaches the cycle
+            ' threads, which reconnect.
         End Try
     End Sub
     ''' <summary>
@@ -572,11 +584,12 @@ Public Class GCU73
 
     ''' <summary>
     ''' Terminate is set first so the cycle loops leave at their next check, including the reconnect
-    ''' loops. A thread paused by Thread_stoppen stays blocked until it is restarted. The socket is
-    ''' shut down only if it is still connected.
+    ''' loops. A thread paused by Thread_stoppen is let go, so that it can end. The socket is shut
+    ''' down only if it is still connected, and closed in any case.
     ''' </summary>
     Public Sub Close()
         Terminate = True
+        halt.Set()
         Try
             If IsNothing(mysocket) Then
 
@@ -589,6 +602,8 @@ Public Class GCU73
             End If
         Catch ex As Exception
             Fehlermeldungen.Add("close")
+        Finally
+            mysocket?.Close()
         End Try
 
     End Sub
@@ -721,11 +736,10 @@ Public Class GCU73
                             RaiseEvent Protokollnummer(WerteRN)
                     End Select
 
-                    ' Both buffers are cleared, so any bytes that arrived after this frame in the
-                    ' same chunk are discarded. Setting Wait and receiveDone ends the cycle
-                    ' thread's wait early with ReceiveOK = True.
+                    ' Receive_GCU has already taken the frame out of Buffer_Receive, so bytes after
+                    ' it in the same chunk stay for the next pass. Setting Wait and receiveDone ends
+                    ' the cycle thread's wait early with ReceiveOK = True.
                     Socket_Receive = ""
-                    Buffer_Receive = ""
                     ReceiveOK = True
                     Wait.Set()
                     receiveDone.Set()
@@ -737,7 +751,6 @@ Public Class GCU73
                     ' failed round. Other odd lengths leave the wait to time out.
                     If locempfang.Contains("<18") Then
                         Socket_Receive = ""
-                        Buffer_Receive = ""
                         ReceiveOK = False
                         Wait.Set()
                         receiveDone.Set()

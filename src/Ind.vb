@@ -18,6 +18,10 @@ Public Class Ind
     ''' </summary>
     Private buffer(1024) As Byte
     Private state As Object
+    ''' <summary>
+    ''' The read posted last. Receive posts another only once it has completed.
+    ''' </summary>
+    Private receiveResult As IAsyncResult
     Private AsyncCB As AsyncCallback = AddressOf Me.ReceiveCallback
     Private AsyncCBSend As AsyncCallback = AddressOf Me.SendCallback
     Private Wait As New System.Threading.AutoResetEvent(True)
@@ -69,6 +73,8 @@ Public Class Ind
 
         Catch ex As Exception
             Fehlermeldungen.Add("close")
+        Finally
+            mysocket?.Close()
         End Try
     End Sub
 
@@ -94,6 +100,7 @@ Public Class Ind
                 connectDone.WaitOne(1000)
             Else
                 If mysocket.Connected = False Then
+                    mysocket.Close()
                     mysocket = Nothing
                     mysocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
                     mysocket.BeginConnect(RemoteEP, New AsyncCallback(AddressOf ConnectCallback), mysocket)
@@ -117,8 +124,8 @@ Public Class Ind
         Try
             Dim s As Socket = ar.AsyncState
 
-            ' EndConnect throws on a refused or failed connect. The empty Catch then leaves
-            ' IsConnected, Farbe and OK unchanged.
+            ' EndConnect throws on a refused or failed connect. The Catch then shows the link as
+            ' down and logs why.
             s.EndConnect(ar)
             ' Set before connectDone is signalled, so a caller woken in Connect already sees True.
             IsConnected = True
@@ -130,6 +137,10 @@ Public Class Ind
             OK = True
             okzeit = Now
         Catch ex As Exception
+            IsConnected = False
+            Farbe = Color.Red
+            OK = False
+            Fehlermeldungen.Add("Connect :  " & ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -155,7 +166,7 @@ Public Class Ind
             sendDone.WaitOne(500)
             Wait.Set()
         Catch ex As Exception
-
+            Fehlermeldungen.Add("Send :  " & ex.Message)
         End Try
     End Sub
     Private Sub SendCallback(ar As IAsyncResult)
@@ -179,7 +190,15 @@ Public Class Ind
     ''' </summary>
     Public Sub Receive()
         Try
-            mysocket.BeginReceive(buffer, 0, 1024, SocketFlags.None, AsyncCB, state)
+            ' A read is posted only when none is pending, so Send_Protokoll does not post a
+            ' second read beside the one that is always armed; the lock keeps the callback's
+            ' re-arm and Send_Protokoll from both posting. The callback ends the read on the
+            ' socket it was posted on.
+            SyncLock buffer
+                If IsNothing(receiveResult) OrElse receiveResult.IsCompleted Then
+                    receiveResult = mysocket.BeginReceive(buffer, 0, 1024, SocketFlags.None, AsyncCB, mysocket)
+                End If
+            End SyncLock
 
         Catch ex As Exception
         End Try
@@ -190,7 +209,7 @@ Public Class Ind
 
             Dim bytesRead As Integer
             ' Read data from the remote device.
-            bytesRead = mysocket.EndReceive(ar)
+            bytesRead = CType(ar.AsyncState, Socket).EndReceive(ar)
             ' Each received byte becomes one character. Socket_Receive holds only this read.
             Socket_Receive = ""
             For i = 0 To bytesRead - 1
@@ -198,8 +217,9 @@ Public Class Ind
             Next
 
             ' Reading is re-armed before evaluation, so incoming data is not held up by the
-            ' display update.
-            Receive()
+            ' display update. A read of 0 bytes means the indicator closed the link, so it is not
+            ' re-armed.
+            If bytesRead > 0 Then Receive()
             ' Passes the text of this read alone.
             Auswerten(Socket_Receive)
 

@@ -47,6 +47,8 @@ Public Class LCD
 
         Catch ex As Exception
 
+        Finally
+            mysocket?.Close()
         End Try
     End Sub
 
@@ -61,6 +63,7 @@ Public Class LCD
             Else
                 ' A connected socket is kept as it is. Only a missing or dropped one is replaced.
                 If mysocket.Connected = False Then
+                    mysocket.Close()
                     mysocket = Nothing
                     mysocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
                     mysocket.BeginConnect(RemoteEP, New AsyncCallback(AddressOf ConnectCallback), mysocket)
@@ -86,9 +89,9 @@ Public Class LCD
 
     Public Sub Send(data As String)
         Try
-            If mysocket.Connected = False Then
-                ' Connect waits up to 1 s, then 100 ms more. If the socket is still not connected,
-                ' the data is dropped without notice.
+            If IsNothing(mysocket) OrElse mysocket.Connected = False Then
+                ' Connect waits up to 1 s, then 100 ms more, also when Connect was never called.
+                ' If the socket is still not connected, the data is dropped without notice.
                 Connect()
                 Threading.Thread.Sleep(100)
             End If

@@ -107,7 +107,7 @@ Public Class WoehwaMinovatech
 
 
             ' Once the first card read starts this timer, it clears Cardnummer every 5000 ms and
-            ' is never stopped. A later read does not restart the count.
+            ' is never stopped. Each later read starts the count again.
             ResetTimer.Interval = 5000
 
         Catch ex As Exception
@@ -137,6 +137,8 @@ Public Class WoehwaMinovatech
 
         Catch ex As Exception
             Fehlermeldungen.Add("close")
+        Finally
+            mysocket?.Close()
         End Try
     End Sub
 #End Region
@@ -200,6 +202,7 @@ Public Class WoehwaMinovatech
 
             Else
                 If mysocket.Connected = False Then
+                    mysocket.Close()
                     mysocket = Nothing
                     mysocket = New Socket(AddressFamily.InterNetwork, _
                                                      SocketType.Stream, _
@@ -253,6 +256,11 @@ Public Class WoehwaMinovatech
             Send(name & "LCDLOCK")
             LCD_Clr()
         Catch ex As Exception
+            ' The connect failed: the link is shown as down and the reason logged.
+            IsConnected = False
+            Farbe = Color.Red
+            OK = False
+            Fehlermeldungen.Add("Connect :  " + ex.Message)
         End Try
     End Sub
 #End Region
@@ -316,17 +324,22 @@ Public Class WoehwaMinovatech
             Dim i As Integer
             Dim read As Integer = mysocket.EndReceive(ar)
 
-            For i = 0 To read - 1
-                ' Bytes are appended one by one to Socket_Receive across callbacks. The text keeps
-                ' growing until Auswerten finds a known keyword and clears it, so a reply split
-                ' over two reads is still parsed.
-                Socket_Receive = Socket_Receive & Chr(buffer(i))
-            Next
+            ' The next read can complete while this one is still parsed, so appending and parsing
+            ' are done by one callback at a time.
+            SyncLock Me
+                For i = 0 To read - 1
+                    ' Bytes are appended one by one to Socket_Receive across callbacks. The text
+                    ' keeps growing until Auswerten finds a known keyword and clears it, so a reply
+                    ' split over two reads is still parsed.
+                    Socket_Receive = Socket_Receive & Chr(buffer(i))
+                Next
 
-            ' The next read is armed before parsing. If Auswerten throws on a malformed reply,
-            ' reception still continues.
-            Receive()
-            Auswerten(Socket_Receive)
+                ' The next read is armed before parsing. If Auswerten throws on a malformed reply,
+                ' reception still continues. A read of 0 bytes means the reader closed the link,
+                ' so it is not re-armed.
+                If read > 0 Then Receive()
+                Auswerten(Socket_Receive)
+            End SyncLock
 
         Catch ex As Exception
             Fehlermeldungen.Add("Receive Callback")
@@ -355,27 +368,28 @@ Public Class WoehwaMinovatech
         End If
 
         If val.Contains("BLOCK") Then
-            Socket_Receive = ""
             CharLocation = val.IndexOf("BLOCK")
             ' The card number is the 4 characters starting 18 after "BLOCK". A shorter reply
-            ' throws here after the buffer has already been cleared.
+            ' throws here, and the text waits in Socket_Receive for the rest.
             Dim F As String = val.Substring(CharLocation + 18, 4)
+            Socket_Receive = ""
 
             Cardnummer = F
             RaiseEvent Card(F)
 
+            ResetTimer.Stop()
             ResetTimer.Start()
 
             OK = True
         End If
 
         If val.Contains("EVENT") Then
-            Socket_Receive = ""
             CharLocation = val.IndexOf("EVENT")
             ' This takes one hex digit 10 characters after "EVENT". Bits read from the highest bit
             ' down map to inputs 3 to 0, and only zero bits are reported. For example, "B" gives
             ' 1011, so only input 2 is added.
             Dim F As String = val.Substring(CharLocation + 10, 1)
+            Socket_Receive = ""
 
             'Umwandeln des Char in eine Binärzahl
             Dim BinString As String = Convert.ToString(Integer.Parse(F, Globalization.NumberStyles.HexNumber), 2).PadLeft(4, "0"c)
@@ -395,12 +409,12 @@ Public Class WoehwaMinovatech
         End If
 
         If val.Contains("INPUTS") Then
-            Socket_Receive = ""
             CharLocation = val.IndexOf("INPUTS")
             ' This takes the 23 characters after "INPUTS" and one separator:
             ' "IO0=1,IO1=0,IO2=1,IO3=1" is four 5-character fields plus 3 commas. That example
             ' reports input 1.
             Dim F As String = val.Substring(CharLocation + 7, 23)
+            Socket_Receive = ""
 
             F = F.Replace("IO0=", "")
             F = F.Replace("IO1=", "")

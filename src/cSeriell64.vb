@@ -147,6 +147,9 @@ Public Class cSeriell64
                 ' directions can share one output.
                 .updateTxtOut(Class1.Gerät.GCU, locresponse, Color.Black)
             End With
+            ' The reply is gathered in Buffer_Receive until auswerten finds a whole one.
+            Buffer_Receive &= locresponse
+            auswerten(Buffer_Receive)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

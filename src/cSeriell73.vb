@@ -148,6 +148,9 @@ Public Class cSeriell73
                 ' Received text is shown in black and sent text in blue (see Send).
                 .updateTxtOut(Class1.Gerät.GCU73, locresponse, Color.Black)
             End With
+            ' The reply is gathered in Buffer_Receive until auswerten finds a whole one.
+            Buffer_Receive &= locresponse
+            auswerten(Buffer_Receive)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

@@ -74,6 +74,6 @@ Public Class corderGCU73 : Inherits GCU73
     ''' Speicher Freigeben
     ''' </summary>
     Public Sub Dispose()
-        Me.Dispose()
+        GC.SuppressFinalize(Me)
     End Sub
 End Class

@@ -93,7 +93,7 @@ Public Class cordergcu
     End Sub
 
     Public Sub Dispose()
-        Dispose()
+        GC.SuppressFinalize(Me)
     End Sub
 
 End Class

@@ -21,15 +21,13 @@ Public Class frmStart
     End Sub
 
     ''' <summary>
-    ''' The cycle threads are foreground threads: every device object is closed, and a paused cycle
-    ''' is let go so that it can end.
+    ''' The cycle threads are foreground threads: every device object is closed, which also lets a
+    ''' paused cycle go so that it can end.
     ''' </summary>
     Private Sub frmStart_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Timer1.Stop()
         GCU7_3?.Close()
-        GCU7_3?.Thread_wiederstarten()
         GCU64?.Close()
-        GCU64?.Thread_wiederstarten()
         KL?.Close()
         Ind_Device?.Close()
         FAZ5?.Close()

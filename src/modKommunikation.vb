@@ -94,7 +94,7 @@ Module modKommunikation
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub

@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Globalization
+Imports System.Reflection
 Imports System.Threading
 Imports Geräte_Testprogramm
 Imports Xunit
@@ -46,9 +47,15 @@ Public Class GeräteTests
                 gcu.Send_Korrekturfaktor(105)
                 gcu.Tarieren()
                 Assert.True(Gegenstelle.Warten(Function() gerät.Text.Contains("05N")))
+                ' Paused: the round of N ends after its 2.3 s wait for a reply, then the cycle waits.
+                gcu.Thread_stoppen()
+                Thread.Sleep(3000)
             Finally
                 gcu.Close()
             End Try
+            ' Trennen lets the paused cycle go, so that it ends.
+            Dim zyklus As Thread = GetType(GCU).GetField("Zyklus", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(gcu)
+            Assert.True(zyklus.Join(10000))
             Assert.Equal(STX & "05?" & ETX & STX & "05S0000001234" & ETX & STX & "05K00105" & ETX & STX & "05N" & ETX, gerät.Text)
             Assert.Equal("004560", gcu.WerteFrage("Gewicht"))
             Assert.Equal("0123", gcu.WerteFrage("Leistung"))
@@ -57,9 +64,17 @@ Public Class GeräteTests
 
     <Fact>
     Sub Kartenleser_Eingänge_Karte_und_Relais()
+        Dim gerät As Gegenstelle = Nothing
         Dim antwort As Func(Of String, String) =
-            Function(t) If(t.Contains("INPUTS"), "KL1,INPUTS IO0=1,IO1=0,IO2=1,IO3=0", If(t.Contains("SET_AUT"), "KL1,BLOCK;4;00000000004711", Nothing))
-        Using gerät As New Gegenstelle(antwort)
+            Function(t)
+                If Not t.Contains("SET_AUT;2") Then Return If(t.Contains("INPUTS"), "KL1,INPUTS IO0=1,IO1=0,IO2=1,IO3=0", If(t.Contains("SET_AUT"), "KL1,BLOCK;4;00000000004711", Nothing))
+                ' The second card comes in two reads.
+                gerät.Senden("KL1,BLOCK;4;0000")
+                Thread.Sleep(200)
+                Return "0000000815"
+            End Function
+        gerät = New Gegenstelle(antwort)
+        Using gerät
             Dim kl As New WoehwaMinovatech(1, "KL1", "127.0.0.1", gerät.Port)
             Try
                 kl.Connect()
@@ -70,12 +85,20 @@ Public Class GeräteTests
                 Assert.True(Gegenstelle.Warten(Function() kl.ret.SequenceEqual({2})))
                 kl.Loadkey("1")
                 Assert.True(Gegenstelle.Warten(Function() kl.Cardnummer = "4711"))
+                kl.Loadkey("2")
+                Assert.True(Gegenstelle.Warten(Function() kl.Cardnummer = "0815"))
                 kl.Set_Relay(1, True, 100)
                 Assert.True(Gegenstelle.Warten(Function() gerät.Text.EndsWith("KL1,RELAY1=OFF")))
+                ' The reader closes the link: its read of 0 bytes is evaluated once and not re-armed.
+                gerät.Dispose()
+                Assert.True(Gegenstelle.Warten(Function() kl.Rohdaten = ""))
+                kl.Rohdaten = "zuletzt"
+                Thread.Sleep(500)
+                Assert.Equal("zuletzt", kl.Rohdaten)
             Finally
                 kl.Close()
             End Try
-            Assert.EndsWith("KL1,SET_AUT;1;FFFFFFFFFFFF;4KL1,RELAY1=ONKL1,RELAY1=OFF", gerät.Text)
+            Assert.EndsWith("KL1,SET_AUT;2;FFFFFFFFFFFF;4KL1,RELAY1=ONKL1,RELAY1=OFF", gerät.Text)
         End Using
     End Sub
 
@@ -91,11 +114,21 @@ Public Class GeräteTests
                 Assert.Equal("G     12.50 kg" & vbCrLf, ind.Rohdaten)
                 ind.Send_Protokoll()
                 Assert.True(Gegenstelle.Warten(Function() ind.Rohdaten.EndsWith("14.17 kg" & vbCrLf)))
+                Assert.Equal("PP", gerät.Text)
+                Assert.Equal("G     14.17 kg" & vbCrLf, ind.Rohdaten)
+                ' The indicator closes the link: its read of 0 bytes is evaluated once and not re-armed.
+                gerät.Dispose()
+                Assert.True(Gegenstelle.Warten(Function() ind.Rohdaten = ""))
+                ind.Rohdaten = "zuletzt"
+                Thread.Sleep(500)
+                Assert.Equal("zuletzt", ind.Rohdaten)
+                ' A refused reconnect shows the link as down.
+                ind.Connect()
+                Assert.True(Gegenstelle.Warten(Function() Not ind.IsConnected))
+                Assert.Equal(Color.Red, ind.Farbe)
             Finally
                 ind.Close()
             End Try
-            Assert.Equal("PP", gerät.Text)
-            Assert.Equal("G     14.17 kg" & vbCrLf, ind.Rohdaten)
         End Using
     End Sub
 

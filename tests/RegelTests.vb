@@ -20,8 +20,8 @@ Public Class RegelTests
             gcu.Receive_GCU(STX & "1" & "0123" & "004560" & ETX)
             gcu.Receive_GCU(STX & "051+0000318000006000306500000000" & ETX)
             gcu.Receive_GCU(STX & "M002416" & "      " & "003481" & "001000" & "   " & "050" & "      " & ETX)
-            gcu.Receive_GCU(STX & "m00002481" & "        " & "00003526" & "00001000" & "   " & "000125" & "   " & ETX)
-            gcu.Receive_GCU(STX & "05E00105" & ETX)
+            ' Two frames in one read.
+            gcu.Receive_GCU(STX & "m00002481" & "        " & "00003526" & "00001000" & "   " & "000125" & "   " & ETX & STX & "05E00105" & ETX)
             Assert.Equal("A", gcu.WerteV("Vorhalt"))
             Assert.Equal("004560", gcu.WerteFrage("Gewicht"))
             Assert.Equal("000006", gcu.WerteY("Protokollnummer"))
@@ -42,6 +42,35 @@ Public Class RegelTests
             gcu.Receive_GCU(Gegenstelle.GCU73Rahmen("99", "0042", "    1234"))
             Assert.All(gcu.WerteRN.Values, Sub(wert) Assert.Null(wert))
             Assert.Contains("auswerten", gcu.Fehlermeldungen)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub GCU73_zwei_Rahmen_in_einem_Lesevorgang()
+        Using gerät As New Gegenstelle()
+            Dim gcu As New GCU73("1", 2, "127.0.0.1", gerät.Port)
+            gcu.Receive_GCU(Gegenstelle.GCU73Rahmen("00", "0000", "    1300") & Gegenstelle.GCU73Rahmen("13", "0042", "    1234"))
+            Assert.Equal("    1300", gcu.WerteRM("Brutto"))
+            Assert.Equal("    1234", gcu.WerteRN("Brutto"))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Serielle_Antwort_in_zwei_Teilen_ergibt_das_Gewicht()
+        Using gerät As New Gegenstelle()
+            Dim rahmen As String = Gegenstelle.GCU73Rahmen("00", "0042", "    1234")
+            Dim seriell73 As New cSeriell73(4, 9600, cEnumGCU73.Parität.None, 8, 1)
+            Dim seriell64 As New cSeriell64(3, 9600, cEnum.Parität.None, 8, 5)
+            Dim gewicht As Integer = 0
+            AddHandler seriell73.Empfangen, Sub(g, roh) gewicht = g
+            For Each teil As String In {rahmen.Substring(0, 30), rahmen.Substring(30)}
+                seriell73.Receive_GCU(teil)
+                seriell64.Receive_GCU(teil)
+            Next
+            Assert.Equal(1234, gewicht)
+            Assert.Equal(rahmen, seriell73.RawData)
+            Assert.Equal(1234, seriell64.Gewicht)
+            Assert.Equal("", seriell64.Buffer_Receive)
         End Using
     End Sub
 
@@ -99,6 +128,8 @@ Public Class RegelTests
         Assert.Null(frage.Order)
         Assert.Contains("new order 1", rn.Fehlermeldungen)
         Assert.Contains("new order 1", frage.Fehlermeldungen)
+        rn.Dispose()
+        frage.Dispose()
     End Sub
 
     <Fact>
