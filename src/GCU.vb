@@ -219,7 +219,7 @@ Public Class GCU
     ''' <remarks></remarks>
     Public Sub Send(ByVal data As String)
         Try
-            modKommunikation.form.updateTxtOut(Class1.Gerät.GCU, data, Color.Blue)
+            modKommunikation.form.updateTxtOut(cEnumGerät.Gerät.GCU, data, Color.Blue)
             ' ASCII encoding turns characters above 127 into '?'.
             Dim bytedata() As Byte = System.Text.Encoding.ASCII.GetBytes(data)
             If mysocket.Connected = False Then
@@ -690,7 +690,7 @@ Public Class GCU
             SyncLock Me.IP
                 Dim response_Start, response_End As Integer
                 Dim locebuffer As String = ""
-                modKommunikation.form.updateTxtOut(Class1.Gerät.GCU, locresponse, Color.Black)
+                modKommunikation.form.updateTxtOut(cEnumGerät.Gerät.GCU, locresponse, Color.Black)
                 Me.Buffer_Receive = Me.Buffer_Receive & locresponse
                 Me.WerteAllg("RawData") = Me.Buffer_Receive
                 Select Case IsNothing(Buffer_Receive)

@@ -233,7 +233,7 @@ Public Class GCU73
         ' Waits at most 500 ms for the send to complete before logging the request in blue.
         sendDone.WaitOne(500)
         Wait.Set()
-        form.updateTxtOut(Class1.Gerät.GCU73, data, Color.Blue)
+        form.updateTxtOut(cEnumGerät.Gerät.GCU73, data, Color.Blue)
 
     End Sub
     Private Sub SendCallback(ByVal ar As IAsyncResult)
@@ -632,7 +632,7 @@ Public Class GCU73
                 Dim start, ende As Integer
                 Dim AnfrageGCU As String = ""
 
-                form.updateTxtOut(Class1.Gerät.GCU73, locresponse, Color.Black)
+                form.updateTxtOut(cEnumGerät.Gerät.GCU73, locresponse, Color.Black)
 
                 Buffer_Receive &= locresponse
                 WerteAllg("RawData") = Buffer_Receive

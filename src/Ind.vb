@@ -149,7 +149,7 @@ Public Class Ind
     Public Sub Send(data As String)
         Try
 
-            modKommunikation.form.updateTxtOut(Class1.Gerät.IND, data, Color.Blue)
+            modKommunikation.form.updateTxtOut(cEnumGerät.Gerät.IND, data, Color.Blue)
             ' Characters outside 0-127 are sent as "?".
             Dim byteData As Byte() = System.Text.Encoding.ASCII.GetBytes(data)
 
@@ -242,7 +242,7 @@ Public Class Ind
 #End Region
     Public Sub Auswerten(val As String)
         Rohdaten = val
-        modKommunikation.form.updateTxtOut(Class1.Gerät.IND, val, Color.Black)
+        modKommunikation.form.updateTxtOut(cEnumGerät.Gerät.IND, val, Color.Black)
     End Sub
 #Region "Leserichtung HMI > Ind"
 

@@ -149,7 +149,7 @@ Public Class LCD
         _b4 = CInt(Val("&h" & byte4))
 
         Send(Chr(_b1) & Chr(_b2) & Chr(_b3) & Chr(_b4))
-        frmStart.updateTxtOut(Class1.Gerät.FAZ5, Chr(_b1) & Chr(_b2) & Chr(_b3) & Chr(_b4), Color.Blue)
+        frmStart.updateTxtOut(cEnumGerät.Gerät.FAZ5, Chr(_b1) & Chr(_b2) & Chr(_b3) & Chr(_b4), Color.Blue)
     End Sub
 
     Property Farbe As Color
@@ -170,16 +170,16 @@ Public Class LCD
                 ' PadRight only lengthens, so text under 15 characters is filled to 15 and longer
                 ' text is sent whole. An Adresse other than "0" to "3" sends nothing.
                 Send(STX & ">" & AD1 & "@" & val.PadRight(15, " "c) & " " & ETX)
-                frmStart.updateTxtOut(Class1.Gerät.FAZ15, STX & ">" & AD1 & "@" & val.PadRight(15, " "c) & " " & ETX, Color.Blue)
+                frmStart.updateTxtOut(cEnumGerät.Gerät.FAZ15, STX & ">" & AD1 & "@" & val.PadRight(15, " "c) & " " & ETX, Color.Blue)
             Case "1"
                 Send(STX & ">" & AD2 & "@" & val.PadRight(15, " "c) & " " & ETX)
-                frmStart.updateTxtOut(Class1.Gerät.FAZ15, STX & ">" & AD2 & "@" & val.PadRight(15, " "c) & " " & ETX, Color.Blue)
+                frmStart.updateTxtOut(cEnumGerät.Gerät.FAZ15, STX & ">" & AD2 & "@" & val.PadRight(15, " "c) & " " & ETX, Color.Blue)
             Case "2"
                 Send(STX & ">" & AD3 & "@" & val.PadRight(15, " "c) & " " & ETX)
-                frmStart.updateTxtOut(Class1.Gerät.FAZ15, STX & ">" & AD3 & "@" & val.PadRight(15, " "c) & " " & ETX, Color.Blue)
+                frmStart.updateTxtOut(cEnumGerät.Gerät.FAZ15, STX & ">" & AD3 & "@" & val.PadRight(15, " "c) & " " & ETX, Color.Blue)
             Case "3"
                 Send(STX & ">" & AD4 & "@" & val.PadRight(15, " "c) & " " & ETX)
-                frmStart.updateTxtOut(Class1.Gerät.FAZ15, STX & ">" & AD4 & "@" & val.PadRight(15, " "c) & " " & ETX, Color.Blue)
+                frmStart.updateTxtOut(cEnumGerät.Gerät.FAZ15, STX & ">" & AD4 & "@" & val.PadRight(15, " "c) & " " & ETX, Color.Blue)
         End Select
 
     End Sub

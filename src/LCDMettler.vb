@@ -17,6 +17,6 @@ Public Class LCDMettler
     Public Overloads Sub Write(val As String)
         Dim frame As String = Chr(2) & Adresse & val & Chr(3)
         Send(frame)
-        frmStart.updateTxtOut(Class1.Gerät.FAZMettler, frame, Color.Blue)
+        frmStart.updateTxtOut(cEnumGerät.Gerät.FAZMettler, frame, Color.Blue)
     End Sub
 End Class

@@ -270,7 +270,7 @@ Public Class WoehwaMinovatech
 
         Try
 
-            form.updateTxtOut(Class1.Gerät.KL, data, Color.Blue)
+            form.updateTxtOut(cEnumGerät.Gerät.KL, data, Color.Blue)
 
             Dim byteData As Byte() = System.Text.Encoding.ASCII.GetBytes(data)
 
@@ -358,7 +358,7 @@ Public Class WoehwaMinovatech
         Dim CharLocation As Integer
 
         Rohdaten = val
-        form.updateTxtOut(Class1.Gerät.KL, val, Color.Black)
+        form.updateTxtOut(cEnumGerät.Gerät.KL, val, Color.Black)
 
         ' Several keywords in one buffer are each handled. Text without a known keyword stays in
         ' Socket_Receive.

@@ -145,7 +145,7 @@ Public Class cSeriell64
 
                 ' Received text is shown in black and sent text in blue (see Send), so both
                 ' directions can share one output.
-                .updateTxtOut(Class1.Gerät.GCU, locresponse, Color.Black)
+                .updateTxtOut(cEnumGerät.Gerät.GCU, locresponse, Color.Black)
             End With
             ' The reply is gathered in Buffer_Receive until auswerten finds a whole one.
             Buffer_Receive &= locresponse
@@ -164,7 +164,7 @@ Public Class cSeriell64
             ' The text is echoed only after Write returns, so text that failed to send is not
             ' shown as sent.
             com.Write(data)
-            form.updateTxtOut(Class1.Gerät.GCU, data, Color.Blue)
+            form.updateTxtOut(cEnumGerät.Gerät.GCU, data, Color.Blue)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

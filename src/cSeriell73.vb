@@ -146,7 +146,7 @@ Public Class cSeriell73
             With form
 
                 ' Received text is shown in black and sent text in blue (see Send).
-                .updateTxtOut(Class1.Gerät.GCU73, locresponse, Color.Black)
+                .updateTxtOut(cEnumGerät.Gerät.GCU73, locresponse, Color.Black)
             End With
             ' The reply is gathered in Buffer_Receive until auswerten finds a whole one.
             Buffer_Receive &= locresponse
@@ -165,7 +165,7 @@ Public Class cSeriell73
             ' The text is echoed only after Write returns, so text that failed to send is not
             ' shown as sent.
             com.Write(data)
-            form.updateTxtOut(Class1.Gerät.GCU73, data, Color.Blue)
+            form.updateTxtOut(cEnumGerät.Gerät.GCU73, data, Color.Blue)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

@@ -41,9 +41,9 @@ Public Class frmStart
     ''' Appends text to a device's output: blue is what was sent, black what came back. Calls from
     ''' other threads are handed to the UI thread.
     ''' </summary>
-    Public Sub updateTxtOut(gerät As Class1.Gerät, text As String, farbe As Color)
+    Public Sub updateTxtOut(gerät As cEnumGerät.Gerät, text As String, farbe As Color)
         If InvokeRequired Then
-            BeginInvoke(New Action(Of Class1.Gerät, String, Color)(AddressOf updateTxtOut), gerät, text, farbe)
+            BeginInvoke(New Action(Of cEnumGerät.Gerät, String, Color)(AddressOf updateTxtOut), gerät, text, farbe)
             Return
         End If
         Dim ausgaben() As RichTextBox = {rtbGCU73, rtbGCU, rtbKL, rtbIND, rtbFAZ5, rtbFAZ15, rtbFAZMettler}

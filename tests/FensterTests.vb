@@ -35,8 +35,8 @@ Public Class FensterTests
         Using fenster As New frmStart()
             Dim handle As IntPtr = fenster.Handle
             Dim sender As New Thread(Sub()
-                                         fenster.updateTxtOut(Class1.Gerät.GCU, "05?", Color.Blue)
-                                         fenster.updateTxtOut(Class1.Gerät.GCU, "004560", Color.Black)
+                                         fenster.updateTxtOut(cEnumGerät.Gerät.GCU, "05?", Color.Blue)
+                                         fenster.updateTxtOut(cEnumGerät.Gerät.GCU, "004560", Color.Black)
                                      End Sub)
             sender.Start()
             sender.Join()

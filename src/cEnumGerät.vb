@@ -1,4 +1,4 @@
-Public Class Class1
+Public Class cEnumGerät
     ''' <summary>
     ''' The devices, each with its own output in the main window.
     ''' </summary>
