@@ -630,7 +630,7 @@ Public Class GCU73
             SyncLock IP
 
                 Dim start, ende As Integer
-                Dim AnfrageGCU As String = ""
+                Dim AntwortGCU As String = ""
 
                 form.updateTxtOut(cEnumGerät.Gerät.GCU73, locresponse, Color.Black)
 
@@ -652,9 +652,9 @@ Public Class GCU73
                             If ende <> -1 And start <> -1 Then
                                 Select Case ende
                                     Case Is > start
-                                        AnfrageGCU = Buffer_Receive.Substring(start, ende - start + 1)
+                                        AntwortGCU = Buffer_Receive.Substring(start, ende - start + 1)
                                         Buffer_Receive = Buffer_Receive.Remove(start, ende - start + 1)
-                                        auswerten(AnfrageGCU)
+                                        auswerten(AntwortGCU)
                                     ' A '>' before the first '<' means the earlier '>' belongs to
                                     ' no frame. The end is then taken from the next ETX (Chr(3))
                                     ' after the '<', and without one the loop waits for more data.
@@ -665,9 +665,9 @@ Public Class GCU73
                                         Else
                                             Exit While
                                         End If
-                                        AnfrageGCU = Buffer_Receive.Substring(start, ende - start + 1)
+                                        AntwortGCU = Buffer_Receive.Substring(start, ende - start + 1)
                                         Buffer_Receive = Buffer_Receive.Remove(start, ende - start + 1)
-                                        auswerten(AnfrageGCU)
+                                        auswerten(AntwortGCU)
 
                                 End Select
                             End If

@@ -521,7 +521,7 @@ Public Class WoehwaMinovatech
 #End Region
 
 #Region "Relaistimer"
-    Private Sub RelaisTimer_Elapsed(ByVal sender As Object,
+    Private Sub RelaisTimer1_Elapsed(ByVal sender As Object,
                                           ByVal e As System.Timers.ElapsedEventArgs) Handles RelaisTimer1.Elapsed
         ' The timer is stopped first so the release is sent only once.
         RelaisTimer1.Stop()
@@ -534,12 +534,12 @@ Public Class WoehwaMinovatech
         Send(name & "RELAY2=OFF")
     End Sub
 
-    Private Sub Timer_Elapsed(ByVal sender As Object,
+    Private Sub okTimer_Elapsed(ByVal sender As Object,
                                           ByVal e As System.Timers.ElapsedEventArgs) Handles okTimer.Elapsed
 
     End Sub
 
-    Private Sub resetTimer_Elapsed(ByVal sender As Object,
+    Private Sub ResetTimer_Elapsed(ByVal sender As Object,
                                            ByVal e As System.Timers.ElapsedEventArgs) Handles ResetTimer.Elapsed
         Cardnummer = ""
     End Sub

@@ -185,7 +185,7 @@ Public Class cSeriell73
     ''' <summary>
     ''' Überprüft ob bereits mit der VKG verbunden
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles tmrVerbindung.Tick
+    Private Sub tmrVerbindung_Tick(sender As Object, e As EventArgs) Handles tmrVerbindung.Tick
         Dim res As Boolean = True
 
         Try
