@@ -229,7 +229,7 @@ Public Class GCU73
 
         ' On a dropped link this throws SocketException, which the cycle threads use to start
         ' reconnecting.
-        mysocket.BeginSend(byterequest, 0, byterequest.Length, 0, AsyncCBSend, mysocket)
+        mysocket.BeginSend(byterequest, 0, byterequest.Length, SocketFlags.None, AsyncCBSend, mysocket)
         ' Waits at most 500 ms for the send to complete before logging the request in blue.
         sendDone.WaitOne(500)
         Wait.Set()
@@ -253,7 +253,7 @@ Public Class GCU73
             ' posted only when none is pending, so a reply is never read into the buffer by two
             ' reads at once.
             If IsNothing(receiveResult) OrElse receiveResult.IsCompleted Then
-                receiveResult = mysocket.BeginReceive(buffer, 0, 1024, 0, AsyncCB, state)
+                receiveResult = mysocket.BeginReceive(buffer, 0, 1024, SocketFlags.None, AsyncCB, state)
             End If
         Catch ex As ObjectDisposedException
             ' Only a socket closed by Close is passed over; a socket error reaches the cycle

@@ -160,7 +160,7 @@ Public Class Ind
                 Farbe = Color.Red
             End If
 
-            mysocket.BeginSend(byteData, 0, byteData.Length, 0, AsyncCBSend, mysocket)
+            mysocket.BeginSend(byteData, 0, byteData.Length, SocketFlags.None, AsyncCBSend, mysocket)
             ' Waits at most 500 ms for SendCallback. Send then returns whether or not the bytes
             ' went out.
             sendDone.WaitOne(500)

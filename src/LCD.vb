@@ -98,7 +98,7 @@ Public Class LCD
             Dim byteData As Byte() = System.Text.Encoding.ASCII.GetBytes(data)
             ' Begin sending the data to the remote device.
             If mysocket.Connected = True Then
-                mysocket.BeginSend(byteData, 0, byteData.Length, 0, AsyncCBSend, mysocket)
+                mysocket.BeginSend(byteData, 0, byteData.Length, SocketFlags.None, AsyncCBSend, mysocket)
                 sendDone.WaitOne(500)
 
                 Wait.Set()

@@ -281,7 +281,7 @@ Public Class WoehwaMinovatech
                 Farbe = Color.Red
             End If
 
-            mysocket.BeginSend(byteData, 0, byteData.Length, 0, AsyncCBSend, mysocket)
+            mysocket.BeginSend(byteData, 0, byteData.Length, SocketFlags.None, AsyncCBSend, mysocket)
             ' The caller is blocked for up to 500 ms, then continues even if the send has not
             ' completed.
             sendDone.WaitOne(500)

@@ -139,7 +139,6 @@ Public Class cSeriell64
     ''' Verarbeitung der Daten
     ''' </summary>
     Public Sub Receive_GCU(ByVal locresponse As String)
-        Dim ua, ub As Char
         Try
             With form
 
@@ -185,15 +184,12 @@ Public Class cSeriell64
     ''' Überprüft ob bereits mit der VKG verbunden
     ''' </summary>
     Private Sub tmrVerbindung_Tick(sender As Object, e As EventArgs) Handles tmrVerbindung.Tick
-        Dim res As Boolean = True
-
         Try
-            ' Case res matches True, so every tick copies the current IsOpen value into
-            ' IsConnected.
+            ' Every tick copies the current IsOpen value into IsConnected.
             Select Case com.IsOpen
                 Case Is = False
                     IsConnected = False
-                Case res
+                Case True
                     IsConnected = True
             End Select
         Catch ex As Exception

@@ -141,7 +141,6 @@ Public Class cSeriell73
     ''' Verarbeitung der Daten
     ''' </summary>
     Public Sub Receive_GCU(ByVal locresponse As String)
-        Dim ua, ub As Char
         Try
             With form
 
@@ -186,15 +185,12 @@ Public Class cSeriell73
     ''' Überprüft ob bereits mit der VKG verbunden
     ''' </summary>
     Private Sub tmrVerbindung_Tick(sender As Object, e As EventArgs) Handles tmrVerbindung.Tick
-        Dim res As Boolean = True
-
         Try
-            ' Case res matches True, so every tick copies the current IsOpen value into
-            ' IsConnected.
+            ' Every tick copies the current IsOpen value into IsConnected.
             Select Case com.IsOpen
                 Case Is = False
                     IsConnected = False
-                Case res
+                Case True
                     IsConnected = True
             End Select
         Catch ex As Exception
